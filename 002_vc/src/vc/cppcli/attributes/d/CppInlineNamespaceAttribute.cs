@@ -1,0 +1,14 @@
+using System;
+
+namespace vc.cppcli.attributes.d;
+
+/// <summary>
+/// Marker attribute applied at assembly level, possibly several times; it holds no state.
+/// </summary>
+[AttributeUsage(AttributeTargets.Assembly, AllowMultiple = true)]
+internal class CppInlineNamespaceAttribute : Attribute
+{
+	public CppInlineNamespaceAttribute(string A_0)
+	{
+	}
+}
