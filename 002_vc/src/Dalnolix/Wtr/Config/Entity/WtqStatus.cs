@@ -1,4 +1,5 @@
 using System;
+using System.IO;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Dalnolix.Wtr.Config.Service;
@@ -205,6 +206,39 @@ public class WtqStatus : IDisposable
 	internal void UpdClr()
 	{
 		m_UdFlg = false;
+	}
+
+	/// <summary>
+	/// Fills the status from a status record (Module1 gives its layout). A change sets UdFlg and
+	/// raises OnUpdated, and is returned.
+	/// </summary>
+	internal bool UpdSet(BinaryReader Src)
+	{
+		object State() => (m_InFlg, m_RxFlg, m_PgFlg, m_LkFlg, m_TxFlg, m_Hardware, m_Firmware, m_HwVersion, m_FwIdent, m_RxRssi, m_RxAntena, m_RxLevel, m_Bateria, m_Estado, m_Progreso);
+		object before = State();
+		byte flags = Src.ReadByte();
+		m_InFlg = (flags & 1) != 0;
+		m_RxFlg = (flags & 2) != 0;
+		m_PgFlg = (flags & 4) != 0;
+		m_LkFlg = (flags & 8) != 0;
+		m_TxFlg = (flags & 16) != 0;
+		m_Hardware = Module1.Get(Src, 16);
+		m_Firmware = Module1.Get(Src, 24);
+		m_HwVersion = Src.ReadUInt32();
+		m_FwIdent = Src.ReadUInt32();
+		m_RxRssi = Src.ReadInt32();
+		m_RxAntena = Src.ReadInt32();
+		m_RxLevel = Src.ReadInt32();
+		m_Bateria = Src.ReadInt32();
+		m_Estado = (EState)Src.ReadInt32();
+		m_Progreso = Src.ReadInt32();
+		if (before.Equals(State()))
+		{
+			return false;
+		}
+		m_UdFlg = true;
+		raise_OnUpdated();
+		return true;
 	}
 
 	private void Release()

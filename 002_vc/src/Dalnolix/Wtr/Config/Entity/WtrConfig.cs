@@ -89,7 +89,7 @@ public class WtrConfig : EqpConfig, IDisposable
 
 	private EAnt m_Antena;
 
-	private List<WtqConfig>? m_WiTraq;
+	private List<WtqConfig> m_WiTraq = new List<WtqConfig>();
 
 	public bool PswdEnable
 	{
@@ -242,10 +242,9 @@ public class WtrConfig : EqpConfig, IDisposable
 	}
 
 	/// <summary>
-	/// Read-only list reference that is never assigned in this class, so it stays null unless set
-	/// elsewhere; callers must check for null.
+	/// Read-only list reference that starts empty; the editor fills and reads it.
 	/// </summary>
-	public List<WtqConfig>? WiTraq => m_WiTraq;
+	public List<WtqConfig> WiTraq => m_WiTraq;
 
 	private void Release()
 	{
