@@ -117,14 +117,14 @@ Public Class FormEqpSet
         If Not m_Ret Then
 
             ' Verifica error
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ErrParams Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Eqp Then
 
                 MsgService.Show("No se pudo guardar el número de serie", MsgBoxStyle.Critical)
                 Return
 
             End If
 
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ErrComm Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
 
                 MsgService.Show("No se pudo guardar el número de serie" & vbCrLf &
                                 "por problemas de comunicación con el equipo", MsgBoxStyle.Critical)
@@ -132,7 +132,7 @@ Public Class FormEqpSet
 
             End If
 
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ErrVersion Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
 
                 MsgService.Show("No se pudo guardar el número de serie" & vbCrLf &
                                 "por problemas de versión", MsgBoxStyle.Critical)
@@ -140,7 +140,7 @@ Public Class FormEqpSet
 
             End If
 
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ErrPassword Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Password Then
 
                 ' A rejected password that was already sent is final. Otherwise the device has
                 ' just revealed it needs one, so password use is switched on, one is asked for,

@@ -64,19 +64,19 @@ Public Class FormFwUpdate
 		' This undoes the wait cursor set when the restart progress arrives.
 		Me.Cursor = Cursors.Default
         If m_Ret = False Then
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EquipoDesconocido Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Eqp Then
                 MsgService.Show("Error de actualización: Equipo desconocido", MsgBoxStyle.Critical)
                 Me.DialogResult = DialogResult.Abort
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.HardwareDesconocido Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Hardware Then
                 MsgService.Show("Error de actualización: Hardware desconocido", MsgBoxStyle.Critical)
                 Me.DialogResult = DialogResult.Abort
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.PolDeviceSarr Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                 MsgService.Show("No se pudo actualizar el firmware debido a problemas de comunicación", MsgBoxStyle.Critical)
                 Me.DialogResult = DialogResult.Abort
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.LicenciaInvalida Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Licence Then
                 MsgService.Show("La licencia ingresada es inválida", MsgBoxStyle.Critical)
                 Me.DialogResult = DialogResult.Abort
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.PasswordIncorrecta Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Password Then
                 'Si se usa password y salta el mensaje de contraseña incorrecta
                 'se manifiesta que es incorrecta, de lo contrario se pide la contraseña
                 'y se da la chance de reintento
@@ -98,7 +98,7 @@ Public Class FormFwUpdate
                         Exit Sub
                     End If
                 End If
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Cancelado Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Cancel Then
                 ' Si WtrCfgSrv.FirmwareUpdate discontinua antes de completarse cancelando el backgroundworker
                 ' su retorno va a ser false para ese caso pidiendo cierre de formulario con Cancel
                 Me.DialogResult = DialogResult.Cancel

@@ -492,13 +492,13 @@ Public Class FormMain
         If System.IO.File.Exists(FileName) Then
             Dim Cfg As EqpConfig = WtrCfgSrv.CfgRead(FileName)
             If Cfg Is Nothing Then
-                If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgReadError Then
+                If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                     MsgService.Show("No se pudo leer la configuración del archivo", MsgBoxStyle.Critical)
 
-                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgFormatError Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Check Then
                     MsgService.Show("El archivo no contiene una configuración válida", MsgBoxStyle.Critical)
 
-                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgEncVersionError Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
                     MsgService.Show("El archivo contiene una configuración con una versión más nueva. Para abrir este archivo es necesario utilizar la última versión del configurador", MsgBoxStyle.Critical)
 
                 Else
@@ -602,25 +602,25 @@ Public Class FormMain
         Cursor = Cursors.Default
         AppEnable = True
         If m_EqpCfg Is Nothing Then
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.CfgReadCommError Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Connect Then
                 MsgService.Show("No se pudo leer la configuración", MsgBoxStyle.Critical)
                 Exit Sub
 
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgReadError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                 MsgService.Show("No se pudo leer la configuración por problemas en la comunicación", MsgBoxStyle.Critical)
                 Exit Sub
 
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgFormatError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Check Then
                 ' An invalid configuration is not fatal. Defaults for this device are loaded and
                 ' the editor still opens.
                 MsgService.Show("El equipo contiene una configuración inválida" & vbNewLine & "Se cargará una configuración por defecto", MsgBoxStyle.Exclamation)
                 m_EqpCfg = WtrCfgSrv.CfgDflt(m_EqpIdt)
 
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgEncVersionError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
                 MsgService.Show("El equipo contiene una configuración con una versión más nueva. Para configurar este equipo es necesario utilizar la última versión del configurador", MsgBoxStyle.Critical)
                 Exit Sub
 
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.PasswordError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Password Then
                 ' If the password was already enabled, it was wrong. Otherwise the device asked
                 ' for one unexpectedly, so the code marks it as protected, prompts once and
                 ' repeats the read. A second rejection then takes the branch above.
@@ -681,13 +681,13 @@ Public Class FormMain
         Dim fw As FirmEty = WtrCfgSrv.FirmwareLoad(OFD_Firmware.FileName)
 
         If fw Is Nothing Then
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgReadError Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                 MsgService.Show("No se pudo abrir o leer el archivo seleccionado", MsgBoxStyle.Critical)
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgFormatError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Check Then
                 MsgService.Show("El archivo seleccionado no contiene un firmware válido (formato inválido)", MsgBoxStyle.Critical)
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.EqpCfgEncVersionError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
                 MsgService.Show("La versión del archivo seleccionado es más nueva y no es compatible con esta versión del configurador. Utilice la última versión de este programa para solucinar el problema.", MsgBoxStyle.Critical)
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.UnknownError Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Eqp Then
                 MsgService.Show("Error general", MsgBoxStyle.Critical)
             End If
             Exit Sub

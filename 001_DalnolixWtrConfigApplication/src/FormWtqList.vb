@@ -100,7 +100,7 @@ Public Class FormWtqList
         End Sub
 
         Private Function EstadoToString(ByVal Sts As WtqStatus.EState, ByVal prg As Integer)
-            If Sts = WtqStatus.EState.Apagado Then
+            If Sts = WtqStatus.EState.Desconectado Then
                 Return "Apagado"
             ElseIf Sts = WtqStatus.EState.Conectando Then
                 If prg > 0 Then
@@ -362,9 +362,9 @@ Public Class FormWtqList
         Me.UseWaitCursor = False
         ' After a close requested by the user, connection errors are not reported.
         If Not m_CancelAsync Then
-            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ConexiónRechazada Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Connect Then
                 MsgService.Show("No se pudo realizar la conexión con Witraq ROUTER " & TextoService.NumDeSerieToString(m_Eqp.NumSerie), MsgBoxStyle.Critical)
-            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ConexiónPerdida Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                 MsgService.Show("Se ha perdido la conexión con Witraq ROUTER " & TextoService.NumDeSerieToString(m_Eqp.NumSerie), MsgBoxStyle.Critical)
             End If
         End If
@@ -571,13 +571,13 @@ Public Class FormWtqList
         If OFD_Firmware.ShowDialog() = DialogResult.OK Then
             Dim fw As FirmEty = WtrCfgSrv.FirmwareLoad(OFD_Firmware.FileName)
             If fw Is Nothing Then
-                If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ConexiónPerdida Then
+                If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                     MsgService.Show("No se pudo abrir o leer el archivo seleccionado", MsgBoxStyle.Critical)
-                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.FormatoInvalido Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Check Then
                     MsgService.Show("El archivo seleccionado no es un archivo de firmware válido (formato inválido)", MsgBoxStyle.Critical)
-                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.VersionIncompatible Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
                     MsgService.Show("La versión del archivo seleccionado es más nueva y no es compatible con esta versión del configurador. Utilice la última versión de este programa para solucinar el problema.", MsgBoxStyle.Critical)
-                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ErrorGeneral Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Eqp Then
                     MsgService.Show("Error general", MsgBoxStyle.Critical)
                 End If
             ElseIf Not wtq.HwName = fw.HwName Then
