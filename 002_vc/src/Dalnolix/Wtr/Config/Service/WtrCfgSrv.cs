@@ -207,8 +207,7 @@ public class WtrCfgSrv
 	/// </summary>
 	public static FirmEty? FirmwareLoad(string fileName)
 	{
-		FirmEty? fw = Module1.FirRead(fileName, out m_FwImage, out m_LastErrCode);
-		return fw;
+		return Module1.FirRead(fileName, out m_FwImage, out m_LastErrCode);
 	}
 
 	/// <summary>
