@@ -374,6 +374,9 @@ Public Class FormWtqList
     Private Sub LV_WiTraq_DrawSubItem(ByVal sender As Object, ByVal e As DrawListViewSubItemEventArgs) Handles LV_WiTraq.DrawSubItem
 
         Dim ch As ColumnHeader = LV_WiTraq.Columns(e.ColumnIndex)
+        ' Each cell drawn here sets its own clip; the Graphics goes back as it was for the cells after it.
+        Dim gs As Drawing.Drawing2D.GraphicsState = e.Graphics.Save()
+        Try
 
         If ch Is CH_Signal Then
 
@@ -508,6 +511,10 @@ Public Class FormWtqList
         Else
             e.DrawDefault = True
         End If
+
+        Finally
+            e.Graphics.Restore(gs)
+        End Try
 
     End Sub
 
