@@ -396,7 +396,7 @@ Public Class FormWtrCfg
 
         ' Seguridad
         m_Cfg.PswdEnable = CB_PwdEnable.Checked
-        m_Cfg.PswdValue = Convert.ToUInt32(TB_Password.Text)
+        m_Cfg.PswdValue = If(TB_Password.Text = "", 0UI, Convert.ToUInt32(TB_Password.Text))
 
     End Sub
 

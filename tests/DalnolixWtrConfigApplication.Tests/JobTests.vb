@@ -75,11 +75,13 @@ Public Class JobTests
             Answer(Of FormWtrCfg)(Sub(d)
                                       Get_(Of SpecialTextBox)(d, "TB_NetName").Text = "Oficina"
                                       Get_(Of RadioButton)(d, "RB_IpAuto").Checked = True
+                                      Get_(Of SpecialTextBox)(d, "TB_Password").Text = ""
                                       Answer(Get_(Of SaveFileDialog)(d, "SFD_Guardar"), file)
                                       Get_(Of Button)(d, "B_Guardar").PerformClick()
                                       d.Close()
                                   End Sub)
             Call_(f, "NuevaConfiguracion")
+            Assert.True(IO.File.Exists(file))
             Dim name As String = Nothing
             Answer(Get_(Of OpenFileDialog)(f, "OFD_CfgAbrir"), file)
             Answer(Of FormWtrCfg)(Sub(d)

@@ -20,6 +20,7 @@ Public MustInherit Class Ui
     Protected ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
     Private ReadOnly m_Answers As New List(Of Func(Of Form, Boolean))
     Private ReadOnly m_Timer As New Windows.Forms.Timer With {.Interval = 50}
+    Private m_Failure As Exception
 
     Protected Sub New()
         Environment.SetEnvironmentVariable("WTR_SEARCH_ADDRESS", "127.0.0.1")
@@ -32,6 +33,7 @@ Public MustInherit Class Ui
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Timer.Stop()
         Directory.Delete(Dir, True)
+        If m_Failure IsNot Nothing Then Throw New Exception("An answer failed", m_Failure)
     End Sub
 
     Private Sub Answer(sender As Object, e As EventArgs)
@@ -54,7 +56,15 @@ Public MustInherit Class Ui
         m_Answers.Add(Function(f)
                           If Not TypeOf f Is T Then Return False
                           ' Outside the timer's tick, so that a window the answer opens gets answered too.
-                          f.BeginInvoke(New MethodInvoker(Sub() Act(f)))
+                          ' Mono drops what a BeginInvoke throws: the window is closed instead, and the test fails at its end.
+                          f.BeginInvoke(New MethodInvoker(Sub()
+                                                              Try
+                                                                  Act(f)
+                                                              Catch ex As Exception
+                                                                  m_Failure = ex
+                                                                  f.Close()
+                                                              End Try
+                                                          End Sub))
                           Return True
                       End Function)
     End Sub
