@@ -732,9 +732,13 @@ Public Class FormMain
         ' device with serial 200 asks for one, and the entered value is then bound to serial 200.
         If fw.FwIdent <> Eq.FirmwareIdent AndAlso fw.LicSn <> Eq.NumSerie Then
             Dim frmlic As New FormLicencia
-            If frmlic.ShowDialog <> DialogResult.OK Then Exit Sub
+            If frmlic.ShowDialog <> DialogResult.OK Then
+                frmlic.Dispose()
+                Exit Sub
+            End If
             fw.LicSn = Eq.NumSerie
             fw.LicValue = frmlic.LicValue
+            frmlic.Dispose()
         End If
 
         Dim frmUpd As New FormFwUpdate(Eq, fw, m_ipAdress)
@@ -757,6 +761,7 @@ Public Class FormMain
             Refresh()
             MsgService.Show("Se ha configurado el número de serie correctamente", MsgBoxStyle.Information)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub MI_Eqp_Buscar_Por_IP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MI_Eqp_Buscar_Por_IP.Click

@@ -603,10 +603,12 @@ Public Class FormWtqList
                         If fw.FwIdent <> wtq.FwIdent AndAlso fw.LicSn <> wtq.NumSerie Then
                             Dim form_lic = New FormLicencia()
                             If form_lic.ShowDialog() <> DialogResult.OK Then
+                                form_lic.Dispose()
                                 Return
                             End If
                             fw.LicSn = wtq.NumSerie
                             fw.LicValue = form_lic.LicValue
+                            form_lic.Dispose()
                         End If
                         Dim form_upd As New FormWtqFwUpd(wtq, m_Eqp, fw)
                         If form_upd.ShowDialog() = DialogResult.OK Then
