@@ -60,9 +60,13 @@ Public Class FormEqpSet
 
             Dim m_FrmPswd As New FormPassword
 
-            If m_FrmPswd.ShowDialog <> DialogResult.OK Then Return
+            If m_FrmPswd.ShowDialog <> DialogResult.OK Then
+                m_FrmPswd.Dispose()
+                Return
+            End If
 
             m_Eqp.PswdValue = m_FrmPswd.PswdValue
+            m_FrmPswd.Dispose()
 
         End If
 
@@ -160,6 +164,7 @@ Public Class FormEqpSet
 
                     ' Guarda contraseña
                     m_Eqp.PswdValue = FrmPasd.PswdValue
+                    FrmPasd.Dispose()
 
                     Cursor = Cursors.WaitCursor
                     B_Aceptar.Enabled = False
@@ -169,6 +174,7 @@ Public Class FormEqpSet
                     Return
 
                 End If
+                FrmPasd.Dispose()
 
                 ' If the prompt is cancelled, PswdEnable stays True, so the next Aceptar asks for
                 ' the password first.

@@ -294,6 +294,7 @@ Public Class FormMain
             MI_Eqp_Firmware.Enabled = False
         End If
         MI_Eqp_Buscar.Enabled = AppEnable
+        MI_Eqp_Buscar_Por_IP.Enabled = AppEnable
     End Sub
 
     Private Sub MI_Eqp_Buscar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MI_Eqp_Buscar.Click
@@ -435,6 +436,7 @@ Public Class FormMain
                 MI_Eqp_Firmware.Enabled = False
             End If
             MI_Eqp_Buscar.Enabled = m_AppEnable
+            MI_Eqp_Buscar_Por_IP.Enabled = m_AppEnable
             MI_Buscar.Enabled = m_AppEnable
             MI_Configurar.Enabled = m_AppEnable
             MI_Separador.Enabled = m_AppEnable
@@ -560,6 +562,8 @@ Public Class FormMain
     Private Sub BuscarEquipoPorIP()
         Dim F As New FormIP
         F.ShowDialog()
+        ' FormIP reports Cancel either way; an empty IP means it was cancelled or held no valid address.
+        If F.IP = "" Then Exit Sub
         m_ipAdress = F.IP
         BuscarEquipos()
     End Sub

@@ -43,10 +43,12 @@ Public Class FormWtqFwUpd
             ' Cancelling the password prompt closes the dialog before the worker has started, so
             ' IsBusy is False and the close goes through.
             If (f.ShowDialog() <> DialogResult.OK) Then
+                f.Dispose()
                 Me.Close()
                 Exit Sub
             Else
                 m_Eqp.PswdValue = f.PswdValue
+                f.Dispose()
             End If
         End If
         ' se inicia Proceso de Actualización del firmware
@@ -74,7 +76,8 @@ Public Class FormWtqFwUpd
     End Sub
     Private Sub BW_Firmware_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BW_Firmware.RunWorkerCompleted
         ' OK only for code 0 and Cancel only for code 7. Every other code, including unlisted
-        ' ones, ends as Abort.
+        ' ones, ends as Abort. A worker that threw returned no code and counts as code 3.
+        If (e.Error IsNot Nothing) Then m_Ret = WtrCfgSrv.ErrCode.ReadWrite
         If (m_Ret = 0) Then
             '
             ' No hay error
@@ -101,11 +104,13 @@ Public Class FormWtqFwUpd
                 Dim f As New FormPassword
                 If (f.ShowDialog() = DialogResult.OK) Then
                     m_Eqp.PswdValue = f.PswdValue
+                    f.Dispose()
                     ' Restarted from the completed handler, where IsBusy is already False. Exit
                     ' Sub keeps the dialog open for the new run.
                     Me.BW_Firmware.RunWorkerAsync()
                     Exit Sub
                 Else
+                    f.Dispose()
                     Me.DialogResult = DialogResult.Abort
                 End If
             End If

@@ -383,11 +383,11 @@ Public Class FormWtqList
             e.DrawBackground()
 
             If e.ItemState And ListViewItemStates.Selected Then
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             End If
 
             ' The clip keeps images inside the cell when the column is narrower than the image.
-            e.Graphics.Clip = New Region(e.Bounds)
+            e.Graphics.SetClip(e.Bounds)
             Dim img As Drawing.Image = m_IL_Signal(CType(e.Item, WtqItem).GetSignalImageIdx())
             ' This centres the image; for example, a cell 48 wide and an image 16 wide give 24 - 8
             ' = 16. The offset is never less than 2 pixels from the cell's left edge.
@@ -404,10 +404,10 @@ Public Class FormWtqList
             e.DrawBackground()
 
             If e.ItemState And ListViewItemStates.Selected Then
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             End If
 
-            e.Graphics.Clip = New Region(e.Bounds)
+            e.Graphics.SetClip(e.Bounds)
             Dim img As Drawing.Image = m_IL_Estado(CType(e.Item, WtqItem).GetLinkImageIdx())
             Dim imgOffset As Integer = e.Bounds.Width / 2 - img.Size.Width / 2
             If imgOffset < 2 Then
@@ -422,10 +422,10 @@ Public Class FormWtqList
             e.DrawBackground()
 
             If e.ItemState And ListViewItemStates.Selected Then
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             End If
 
-            e.Graphics.Clip = New Region(e.Bounds)
+            e.Graphics.SetClip(e.Bounds)
             Dim img As Drawing.Image = m_IL_Estado(CType(e.Item, WtqItem).GetRxImageIdx())
             Dim imgOffset As Integer = e.Bounds.Width / 2 - img.Size.Width / 2
             If imgOffset < 2 Then
@@ -440,10 +440,10 @@ Public Class FormWtqList
             e.DrawBackground()
 
             If e.ItemState And ListViewItemStates.Selected Then
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             End If
 
-            e.Graphics.Clip = New Region(e.Bounds)
+            e.Graphics.SetClip(e.Bounds)
 
             Dim bat_level As Integer = CType(e.Item, WtqItem).GetBatteryLevel()
             Dim img As Drawing.Image
@@ -507,6 +507,10 @@ Public Class FormWtqList
             Else
                 e.Graphics.DrawString("---%", TextFont, TextBrush, New Drawing.PointF(imgX + 30, imgY + 12), TextFonFR)
             End If
+            LinePen.Dispose()
+            TextFont.Dispose()
+            TextFonFR.Dispose()
+            TextBrush.Dispose()
 
         Else
             e.DrawDefault = True
@@ -604,6 +608,7 @@ Public Class FormWtqList
                             Dim form_lic = New FormLicencia()
                             If form_lic.ShowDialog() <> DialogResult.OK Then
                                 form_lic.Dispose()
+                                form.Dispose()
                                 Return
                             End If
                             fw.LicSn = wtq.NumSerie
@@ -614,8 +619,10 @@ Public Class FormWtqList
                         If form_upd.ShowDialog() = DialogResult.OK Then
                             MsgService.Show("Firmware actualizado correctamente", MsgBoxStyle.Information)
                         End If
+                        form_upd.Dispose()
                     End If
                 End If
+                form.Dispose()
             End If
         End If
 

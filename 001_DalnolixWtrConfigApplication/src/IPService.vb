@@ -136,7 +136,8 @@ Friend Class IPService
                 For i = 0 To ipas.Length - 1
                     IpAddrNum = inet_addr(ipas(i))
                     SubnetMaskNum = inet_addr(sma(i))
-                    If IpAddrNum <> INADDR_ANY Then
+                    ' An IPv6 entry gives INADDR_NONE and is skipped.
+                    If IpAddrNum <> INADDR_ANY And IpAddrNum <> INADDR_NONE Then
                         If (IpAddrNum And SubnetMaskNum) = (HostIp And SubnetMaskNum) Then
                             Return True
                         End If

@@ -148,6 +148,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub SensorFirmwareUpdateThatThrowsIsNotReportedAsDone()
+        Using f As New FormWtqFwUpd(Nothing, New EqpIdent, Nothing)
+            Assert.Equal(DialogResult.Abort, f.ShowDialog())
+        End Using
+        Assert.Equal({"No se pudo actualizar el firmware del sensor debido a un problema de comunicación con WiTraq ROUTER"}, Msgs)
+    End Sub
+
+    <Fact>
     Public Sub RouterFirmwareIsUpdatedAndTheRowShowsIt()
         Using Stand()
             Dim fir As String = Path.Combine(Dir, "wtr.fir")
