@@ -110,7 +110,7 @@ Public Class FormEqpSet
 
     End Sub
 
-    Private Sub BW_WriteCfg_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BW_SetWrite.RunWorkerCompleted
+    Private Sub BW_SetWrite_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BW_SetWrite.RunWorkerCompleted
 
         ' Re-enabling comes first so the Closing handler lets the dialog close again, including
         ' through DialogResult below.

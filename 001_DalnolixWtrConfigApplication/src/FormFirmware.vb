@@ -10,7 +10,7 @@ Public Class FormFirmware
 	''' <summary>
 	''' Load reads Value's fields without a check, so it must not be Nothing.
 	''' </summary>
-	Private Sub FormFirmWare_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+	Private Sub FormFirmware_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 		Me.TB_Nombre.Text = Me.m_Fw.FwName
 		Me.TB_Version.Text = Me.m_Fw.FwVersion
 		Me.TB_Descripcion.Text = Me.m_Fw.FwDescripcion

@@ -408,7 +408,7 @@ Public Class FormMain
         ConfigurarEquipo()
     End Sub
 
-    Private Sub LV_ADQ_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LV_Equipos.ColumnClick
+    Private Sub LV_Equipos_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles LV_Equipos.ColumnClick
         m_EquipoComparer.OrdenarColumna(e.Column)
         LV_Equipos.Sort()
     End Sub

@@ -31,7 +31,7 @@ Public Class FormWtqFwUpd
     '
     ' Start/End
     '
-    Private Sub FormFwUpdate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormWtqFwUpd_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' muestro el Form
         Me.Show()
         ' se verifica si está habilitado el uso de Password
@@ -58,7 +58,7 @@ Public Class FormWtqFwUpd
     ''' The dialog cannot close while the worker runs. Closing only requests cancellation, and
     ''' RunWorkerCompleted calls Close again once the worker has stopped.
     ''' </summary>
-    Private Sub FormFwUpdate_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
+    Private Sub FormWtqFwUpd_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
         If (B_Cancelar.Enabled) Then
             BW_Firmware.CancelAsync()
         End If

@@ -214,7 +214,7 @@ Public Class FormWtrCfg
         End If
     End Sub
 
-    Private Sub BW_WriteCfg_DoWork(sender As Object, e As DoWorkEventArgs) Handles BW_CfgWrite.DoWork
+    Private Sub BW_CfgWrite_DoWork(sender As Object, e As DoWorkEventArgs) Handles BW_CfgWrite.DoWork
         m_Ret = WtrCfgSrv.CfgWrite(m_Eqp, m_Cfg, m_ip)
         If m_Ret Then
             ' After a successful write, NetIdent is polled up to 100 times until the device
@@ -226,7 +226,7 @@ Public Class FormWtrCfg
         End If
     End Sub
 
-    Private Sub BW_WriteCfg_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BW_CfgWrite.RunWorkerCompleted
+    Private Sub BW_CfgWrite_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BW_CfgWrite.RunWorkerCompleted
         TabControl.Enabled = True
         ' B_Aceptar must be enabled again before DialogResult is set below, or FormWtrCfg_Closing
         ' would cancel the close that setting DialogResult starts.
