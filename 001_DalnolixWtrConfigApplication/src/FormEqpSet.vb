@@ -58,15 +58,15 @@ Public Class FormEqpSet
         ' Verifica password
         If m_Eqp.PswdEnable Then
 
-            Dim m_FrmPswd As New FormPassword
+            Dim FrmPswd As New FormPassword
 
-            If m_FrmPswd.ShowDialog <> DialogResult.OK Then
-                m_FrmPswd.Dispose()
+            If FrmPswd.ShowDialog <> DialogResult.OK Then
+                FrmPswd.Dispose()
                 Return
             End If
 
-            m_Eqp.PswdValue = m_FrmPswd.PswdValue
-            m_FrmPswd.Dispose()
+            m_Eqp.PswdValue = FrmPswd.PswdValue
+            FrmPswd.Dispose()
 
         End If
 
@@ -158,13 +158,13 @@ Public Class FormEqpSet
 
                 ' Habilita contraseña
                 m_Eqp.PswdEnable = True
-                Dim FrmPasd As New FormPassword
+                Dim FrmPswd As New FormPassword
 
-                If FrmPasd.ShowDialog = DialogResult.OK Then
+                If FrmPswd.ShowDialog = DialogResult.OK Then
 
                     ' Guarda contraseña
-                    m_Eqp.PswdValue = FrmPasd.PswdValue
-                    FrmPasd.Dispose()
+                    m_Eqp.PswdValue = FrmPswd.PswdValue
+                    FrmPswd.Dispose()
 
                     Cursor = Cursors.WaitCursor
                     B_Aceptar.Enabled = False
@@ -174,7 +174,7 @@ Public Class FormEqpSet
                     Return
 
                 End If
-                FrmPasd.Dispose()
+                FrmPswd.Dispose()
 
                 ' If the prompt is cancelled, PswdEnable stays True, so the next Aceptar asks for
                 ' the password first.

@@ -476,8 +476,8 @@ Public Class FormMain
     End Property
 
     Private Sub NuevaConfiguracion()
-        Dim but As New FormWtrCfg(Nothing, New WtrConfig, m_ipAdress)
-        but.ShowDialog()
+        Dim frm As New FormWtrCfg(Nothing, New WtrConfig, m_ipAdress)
+        frm.ShowDialog()
     End Sub
 
     Private Sub AbrirConfiguracion()

@@ -468,10 +468,10 @@ Public Class FormWtqList
 
             Dim LinePen As New System.Drawing.Pen(Drawing.Color.FromArgb(127, 85, 85, 85), 1)
             Dim TextFont As New Drawing.Font("Arial", 11, GraphicsUnit.Pixel)
-            Dim TextFonFR As New Drawing.StringFormat()
+            Dim TextFormat As New Drawing.StringFormat()
             Dim TextBrush As New Drawing.SolidBrush(Drawing.Color.FromArgb(136, 136, 136))
-            TextFonFR.LineAlignment = StringAlignment.Center
-            TextFonFR.Alignment = StringAlignment.Center
+            TextFormat.LineAlignment = StringAlignment.Center
+            TextFormat.Alignment = StringAlignment.Center
 
             If bat_level >= 0 AndAlso bat_level <= 100 Then
                 Dim bat_h As Integer
@@ -503,13 +503,13 @@ Public Class FormWtqList
                 Else
                     TextBrush.Color = SystemColors.WindowText
                 End If
-                e.Graphics.DrawString(bat_level.ToString() & "%", TextFont, TextBrush, New Drawing.PointF(imgX + 30, imgY + 12), TextFonFR)
+                e.Graphics.DrawString(bat_level.ToString() & "%", TextFont, TextBrush, New Drawing.PointF(imgX + 30, imgY + 12), TextFormat)
             Else
-                e.Graphics.DrawString("---%", TextFont, TextBrush, New Drawing.PointF(imgX + 30, imgY + 12), TextFonFR)
+                e.Graphics.DrawString("---%", TextFont, TextBrush, New Drawing.PointF(imgX + 30, imgY + 12), TextFormat)
             End If
             LinePen.Dispose()
             TextFont.Dispose()
-            TextFonFR.Dispose()
+            TextFormat.Dispose()
             TextBrush.Dispose()
 
         Else

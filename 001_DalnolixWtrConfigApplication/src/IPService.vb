@@ -38,10 +38,10 @@ Friend Class IPService
         If Ip = INADDR_ANY Then Return False
 
         ' obtengamos los valores de los octetos de la dirección IP
-        Dim LastOcted As UInteger = (Ip And &HFF)
-        Dim ThirdOcted As UInteger = (Ip >> 8) And &HFF
-        Dim SecondOcted As UInteger = (Ip >> 16) And &HFF
-        Dim FirstOcted As UInteger = (Ip >> 24) And &HFF
+        Dim LastOctet As UInteger = (Ip And &HFF)
+        Dim ThirdOctet As UInteger = (Ip >> 8) And &HFF
+        Dim SecondOctet As UInteger = (Ip >> 16) And &HFF
+        Dim FirstOctet As UInteger = (Ip >> 24) And &HFF
 
         ' las siguientes IPs no pueden usarse en una subred:
         '  0.x.x.x --> todas las clases
@@ -52,30 +52,30 @@ Friend Class IPService
         '  32-bit 1's --> todas las clases
         '  Clase E, D --> 224.x.x.x or más 
 
-        If LastOcted = 0 Then Return False
-        If LastOcted = 127 Then Return False
-        If LastOcted >= 224 Then Return False
+        If LastOctet = 0 Then Return False
+        If LastOctet = 127 Then Return False
+        If LastOctet >= 224 Then Return False
 
         ' Para redes clase A
-        If LastOcted < 128 Then
+        If LastOctet < 128 Then
             ' The class A host part is the last three dotted octets, so x.0.0.0 and x.255.255.255
             ' fail.
-            If (ThirdOcted = 0 And SecondOcted = 0 And FirstOcted = 0) Then Return False
-            If (ThirdOcted = 255 And SecondOcted = 255 And FirstOcted = 255) Then Return False
+            If (ThirdOctet = 0 And SecondOctet = 0 And FirstOctet = 0) Then Return False
+            If (ThirdOctet = 255 And SecondOctet = 255 And FirstOctet = 255) Then Return False
             Return True
         End If
 
         ' Para redes clase B
-        If LastOcted < 192 Then
-            If (SecondOcted = 0 And FirstOcted = 0) Then Return False
-            If (SecondOcted = 255 And FirstOcted = 255) Then Return False
+        If LastOctet < 192 Then
+            If (SecondOctet = 0 And FirstOctet = 0) Then Return False
+            If (SecondOctet = 255 And FirstOctet = 255) Then Return False
             Return True
         End If
 
         ' Para redes clase C
-        If (FirstOcted = 0) Then Return False
+        If (FirstOctet = 0) Then Return False
         ' The class C host part is only the highest byte, which is the last dotted octet.
-        If (FirstOcted = 255) Then Return False
+        If (FirstOctet = 255) Then Return False
 
         ' La dirección IP es válida, no está en ninguna categoría de IP no válida
         Return True

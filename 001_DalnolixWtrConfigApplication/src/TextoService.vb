@@ -1,13 +1,13 @@
 Public Class TextoService
     Public Shared Function NumDeSerieToString(ByVal Value As UInteger) As String
-        Dim TmpA As UInteger
-        Dim TmpB As UInteger
+        Dim Prefijo As UInteger
+        Dim Numero As UInteger
 
         ' Splits at five digits, so 123456789 gives "1234-56789" and 42 gives "0000-00042". D4
         ' only pads, so larger values get a longer first part.
-        TmpA = Value \ 100000
-        TmpB = Value Mod 100000
-        Return TmpA.ToString("D4") & "-" & TmpB.ToString("D5")
+        Prefijo = Value \ 100000
+        Numero = Value Mod 100000
+        Return Prefijo.ToString("D4") & "-" & Numero.ToString("D5")
     End Function
 
     Public Shared Function HardwareToString(ByVal Version As UInteger, ByVal Revision As UInteger) As String
