@@ -75,21 +75,21 @@ Public Class FormWtqFwUpd
         m_Ret = WtrCfgSrv.FirmwareUpdate(m_Wtq, m_Eqp, m_Fw, Me.BW_Firmware)
     End Sub
     Private Sub BW_Firmware_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BW_Firmware.RunWorkerCompleted
-        ' OK only for code 0 and Cancel only for code 7. Every other code, including unlisted
-        ' ones, ends as Abort. A worker that threw returned no code and counts as code 3.
+        ' OK only for None and Cancel only for Cancel. Every other code, including unlisted
+        ' ones, ends as Abort. A worker that threw returned no code and counts as ReadWrite.
         If (e.Error IsNot Nothing) Then m_Ret = WtrCfgSrv.ErrCode.ReadWrite
-        If (m_Ret = 0) Then
+        If (m_Ret = WtrCfgSrv.ErrCode.None) Then
             '
             ' No hay error
             '
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        ElseIf (m_Ret = 3) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.ReadWrite) Then
             MsgService.Show("No se pudo actualizar el firmware del sensor debido a un problema de comunicación con WiTraq ROUTER", MsgBoxStyle.Critical)
             Me.DialogResult = DialogResult.Abort
-        ElseIf (m_Ret = 8) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.Licence) Then
             MsgService.Show("La licencia ingresada es inválida", MsgBoxStyle.Critical)
             Me.DialogResult = DialogResult.Abort
-        ElseIf (m_Ret = 9) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.Password) Then
             '
             ' El dispositivo solicita el ingreso de un Password
             '
@@ -114,16 +114,16 @@ Public Class FormWtqFwUpd
                     Me.DialogResult = DialogResult.Abort
                 End If
             End If
-        ElseIf (m_Ret = 2) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.Connect) Then
             MsgService.Show("No se pudo actualizar el firmware del sensor debido a que el WiTraq no se ha comunicado con el WiTraq ROUTER", MsgBoxStyle.Critical)
             Me.DialogResult = DialogResult.Abort
-        ElseIf (m_Ret = 10) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.NotReady) Then
             MsgService.Show("No se pudo actualizar el firmware del sensor debido a un problema de comunicación con WiTraq", MsgBoxStyle.Critical)
             Me.DialogResult = DialogResult.Abort
-        ElseIf (m_Ret = 5) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.Version) Then
             MsgService.Show("El firmware del sensor no ha sido actualizado, por favor intente actualizarlo nuevamente", MsgBoxStyle.Critical)
             Me.DialogResult = DialogResult.Abort
-        ElseIf (m_Ret = 7) Then
+        ElseIf (m_Ret = WtrCfgSrv.ErrCode.Cancel) Then
             '
             ' Se canceló la operación
             '

@@ -194,11 +194,11 @@ Public Class FormWtrCfg
             If Cfg Is Nothing Then
                 ' A null result is paired with LastErrCode to choose the message; unknown codes
                 ' get the generic one.
-                If WtrCfgSrv.LastErrCode = 3 Then
+                If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                     MsgService.Show("No se pudo leer la configuración desde el archivo seleccionado", MsgBoxStyle.Critical)
-                ElseIf WtrCfgSrv.LastErrCode = 4 Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Check Then
                     MsgService.Show("El archivo selecionado no contiene una configuración válida", MsgBoxStyle.Critical)
-                ElseIf WtrCfgSrv.LastErrCode = 5 Then
+                ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
                     MsgService.Show("El archivo seleccionado contiene una configuración con una versión más nueva. Para abrir este archivo es necesario utilizar la última versión del configurador", MsgBoxStyle.Critical)
                 Else
                     MsgService.Show("No se pudo leer la configuración desde el archivo seleccionado", MsgBoxStyle.Critical)
@@ -233,12 +233,12 @@ Public Class FormWtrCfg
         B_Aceptar.Enabled = True
         Me.Cursor = Cursors.Default
         If (Not m_Ret) Then
-            If WtrCfgSrv.LastErrCode = 1 Then
+            If WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Eqp Then
                 MsgService.Show("No se pudo guardar la configuración", MsgBoxStyle.Critical)
-            ElseIf WtrCfgSrv.LastErrCode = 3 Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.ReadWrite Then
                 MsgService.Show("No se pudo guardar la configuración" & vbCrLf &
                                 "por problemas de comunicación con el equipo", MsgBoxStyle.Critical)
-            ElseIf WtrCfgSrv.LastErrCode = 5 Then
+            ElseIf WtrCfgSrv.LastErrCode = WtrCfgSrv.ErrCode.Version Then
                 MsgService.Show("No se pudo guardar la configuración" & vbCrLf &
                                 "por problemas con la versión de la misma", MsgBoxStyle.Critical)
             Else
