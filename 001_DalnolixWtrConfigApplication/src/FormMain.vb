@@ -185,11 +185,11 @@ Public Class FormMain
         Catch ex As Exception
             'Nada que hacer
         End Try
-        hWnd = FindWindow(CType(Nothing, String), AppTitle)
+        hWnd = FindWindow(Nothing, AppTitle)
         Dim msg As String = "No se pudo configurar el firewall adecuadamente" & vbNewLine & vbNewLine & "Codigo de error: " & ErrCode.ToString
         If ErrSubCode > 0 Then msg = msg & " (" & ErrSubCode.ToString & ")"
         ' 48 is MB_ICONEXCLAMATION.
-        MessageBox(hWnd, msg, AppTitle, CType(48I, UInt32))
+        MessageBox(hWnd, msg, AppTitle, 48UI)
     End Sub
 
     Private Declare Function CloseHandle Lib "kernel32.dll" (ByVal hObject As Integer) As Boolean
@@ -217,7 +217,7 @@ Public Class FormMain
                     If System.Environment.OSVersion.Version.Major >= 6 Then
                         Dim sei As SHELLEXECUTEINFO, iRet As Integer
                         sei = New SHELLEXECUTEINFO
-                        sei.hwnd = FindWindow(CType(Nothing, String), AppTitle)
+                        sei.hwnd = FindWindow(Nothing, AppTitle)
                         ' cbSize must be the marshalled size of the structure, not the managed
                         ' one, or ShellExecuteEx rejects the call.
                         sei.cbSize = System.Runtime.InteropServices.Marshal.SizeOf(sei)

@@ -42,7 +42,7 @@ Public Class FormWtqCfg
             'Editar un witraq existente
             Me.CB_Canal.SelectedItem = m_Wtq.Channel
             ' Keeps only the last five digits for the box, so 542001234 shows as "01234".
-            Me.TB_NumSerie.Text = (CUInt(m_Wtq.NumSerie) Mod 100000).ToString("D5")
+            Me.TB_NumSerie.Text = (m_Wtq.NumSerie Mod 100000).ToString("D5")
             Me.TB_Nombre.Text = m_Wtq.Name
         End If
     End Sub

@@ -523,7 +523,7 @@ Public Class FormWtrCfg
             ' Network address plus one in the most significant byte of the UInt32, computed as
             ' Long. Example: ip &H0A01A8C0 with mask &H00FFFFFF gives &H0001A8C0, and the gateway
             ' becomes &H0101A8C0.
-            IB_DftGwy.IpAddr = CType((IB_IpAddress.IpAddr And IB_SubNetMask.IpAddr), UInt32) + &H1000000L
+            IB_DftGwy.IpAddr = (IB_IpAddress.IpAddr And IB_SubNetMask.IpAddr) + &H1000000L
         End If
     End Sub
 

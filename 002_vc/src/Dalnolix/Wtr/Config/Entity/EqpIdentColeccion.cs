@@ -9,17 +9,17 @@ namespace Dalnolix.Wtr.Config.Entity;
 /// </summary>
 public class EqpIdentColeccion : ReadOnlyCollectionBase
 {
-	public EqpIdent this[int Index] => (EqpIdent)base.InnerList[Index];
+	public EqpIdent this[int Index] => (EqpIdent)InnerList[Index];
 
 	public int IndexOf(EqpIdent Value)
 	{
-		return base.InnerList.IndexOf(Value);
+		return InnerList.IndexOf(Value);
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
 	public bool Contains(EqpIdent Value)
 	{
-		return base.InnerList.Contains(Value);
+		return InnerList.Contains(Value);
 	}
 
 	/// <summary>
@@ -27,7 +27,7 @@ public class EqpIdentColeccion : ReadOnlyCollectionBase
 	/// </summary>
 	internal int Add(EqpIdent Value)
 	{
-		return base.InnerList.Add(Value);
+		return InnerList.Add(Value);
 	}
 
 	/// <summary>

@@ -163,13 +163,7 @@ public class WtqStatus : IDisposable
 	[SpecialName]
 	protected static void raise_OnUpdated()
 	{
-		// Reading the delegate into a local first means a handler removed on another thread cannot
-		// make the null check and call see different values.
-		UpdatedHandler updatedHandler = WtqStatus.OnUpdated;
-		if (updatedHandler != null)
-		{
-			updatedHandler();
-		}
+		OnUpdated?.Invoke();
 	}
 
 	/// <summary>
@@ -179,8 +173,8 @@ public class WtqStatus : IDisposable
 	internal unsafe WtqStatus(int Chn, void* Src)
 	{
 		m_Channel = (uint)Chn;
-		m_NumSerie = (uint)(*(int*)Src);
-		m_Name = Module1.mstring((sbyte*)((nint)Src + 4), 24);
+		m_NumSerie = *(uint*)Src;
+		m_Name = Module1.mstring((sbyte*)Src + 4, 24);
 		m_InFlg = false;
 		m_RxFlg = false;
 		m_PgFlg = false;
