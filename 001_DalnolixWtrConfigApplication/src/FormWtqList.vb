@@ -466,7 +466,6 @@ Public Class FormWtqList
             Dim destRect As New Rectangle(imgX, imgY, img.Size.Width, img.Size.Height)
             e.Graphics.DrawImage(img, destRect, New Rectangle(0, 0, img.Width, img.Height), Drawing.GraphicsUnit.Pixel)
 
-            Dim LinePen As New System.Drawing.Pen(Drawing.Color.FromArgb(127, 85, 85, 85), 1)
             Dim TextFont As New Drawing.Font("Arial", 11, GraphicsUnit.Pixel)
             Dim TextFormat As New Drawing.StringFormat()
             Dim TextBrush As New Drawing.SolidBrush(Drawing.Color.FromArgb(136, 136, 136))
@@ -507,7 +506,6 @@ Public Class FormWtqList
             Else
                 e.Graphics.DrawString("---%", TextFont, TextBrush, New Drawing.PointF(imgX + 30, imgY + 12), TextFormat)
             End If
-            LinePen.Dispose()
             TextFont.Dispose()
             TextFormat.Dispose()
             TextBrush.Dispose()

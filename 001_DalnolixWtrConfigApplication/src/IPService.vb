@@ -126,7 +126,6 @@ Friend Class IPService
         objCol = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & strComputer & "\root\cimv2").ExecQuery(
             "SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
         For Each objItem In objCol
-            Dim sa = objItem.Description & vbCrLf ' description of the network adapter
             Dim ipas As Array = objItem.IPAddress ' IP address collection
             Dim sma As Array = objItem.IPSubnet ' Subnet mask collection
 
